@@ -381,6 +381,7 @@ Partial Class frmStopWatch
         '
         'KeepAlive
         '
+        Me.KeepAlive.Enabled = True
         Me.KeepAlive.Interval = 30000
         '
         'frmStopWatch

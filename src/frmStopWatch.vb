@@ -233,17 +233,18 @@ Public Class frmStopWatch
                 txtTime.Text = Format(TimeTotal.Days, "###0") & " days  " & Format(TimeTotal.Hours, "###0") & ":" & Format(TimeTotal.Minutes, "00") & ":" & Format(TimeTotal.Seconds, "00")
                 ' TimeTo is the absolute whole-second distance to EndTime, so it counts up again
                 ' after the end. The keep-awake step therefore also fires in the first
-                ' WakeLeadTime seconds of overage, and the completion branch runs only on a tick
-                ' that lands exactly on 0.
+                ' WakeLeadTime seconds of overage. DateDiff truncates, so TimeTo is 0 for a second
+                ' on each side of EndTime, and the completion branch runs on the first such tick.
                 TimeTo = CType(Math.Abs(DateDiff(DateInterval.Second, Now, EndTime)), Integer)
 
                 ' Timing kludge to keep the hardware awake during the last WakeLeadTime seconds
                 If (TimeTo <= WakeLeadTime) And (TimeTo Mod 5 = 0) Then
-                    SetSystemPowerState(Nothing, POWER_STATE_ON, POWER_FORCE)
+                    ' Mono's VBByRefStr marshalling throws on a Nothing name, so no name is passed as "".
+                    SetSystemPowerState("", POWER_STATE_ON, POWER_FORCE)
                     SystemTimerReset()
                 End If
 
-                If TimeTo = 0 Then
+                If TimeTo = 0 And lblTime.Text <> "Overage" Then
                     lblTime.Text = "Overage"
                     makenoise()
                     MessageBox.Show("COUNTDOWN COMPLETE!")
