@@ -361,7 +361,7 @@ Public Class frmStopWatch
         End If
     End Sub
 
-    Private Sub chkRepeat_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkRepeat.CheckStateChanged
+    Private Sub chkRepeat_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkRepeat.CheckedChanged
         lblInterval.Enabled = chkRepeat.Checked
         cmbRepeatInterval.Enabled = chkRepeat.Checked
     End Sub

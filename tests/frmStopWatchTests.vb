@@ -84,6 +84,7 @@ Public Class frmStopWatchTests
         Assert.False(Form.radBeep.Checked)
         Assert.True(Form.chkRepeat.Checked)
         Assert.Equal("10", Form.cmbRepeatInterval.Text)
+        Assert.True(Form.cmbRepeatInterval.Enabled)
         Assert.Equal("/tmp/alert.wav", Form.txtFname.Text)
         Assert.True(Form.chkMute.Checked)
     End Sub
