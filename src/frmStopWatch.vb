@@ -361,6 +361,7 @@ Public Class frmStopWatch
         End If
     End Sub
 
+    ' CheckedChanged, since Mono raises no CheckStateChanged when LoadSettings sets Checked.
     Private Sub chkRepeat_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkRepeat.CheckedChanged
         lblInterval.Enabled = chkRepeat.Checked
         cmbRepeatInterval.Enabled = chkRepeat.Checked
