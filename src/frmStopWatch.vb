@@ -59,6 +59,10 @@ Public Class frmStopWatch
     Declare Function CeRunAppAtTime Lib "coredll" ( _
     <MarshalAs(UnmanagedType.VBByRefStr)> ByRef _
         AppName As String, ByRef ExecTime As SYSTEMTIME) As Boolean
+    ' IntPtr.Zero passes a null time, which cancels the scheduled run.
+    Declare Function CeRunAppAtTime Lib "coredll" ( _
+    <MarshalAs(UnmanagedType.VBByRefStr)> ByRef _
+        AppName As String, ByVal ExecTime As IntPtr) As Boolean
 
     'Overcoming idle timer CF
     Declare Sub SystemTimerReset Lib "coredll.dll" Alias "SystemIdleTimerReset" ()
@@ -66,7 +70,7 @@ Public Class frmStopWatch
     Public Sub cleanup(ByVal sender As Object, ByVal e As EventArgs) _
     Handles Me.Closed
 
-        WakeSet = CeRunAppAtTime(FullAppName, Nothing)
+        WakeSet = CeRunAppAtTime(FullAppName, IntPtr.Zero)
 
     End Sub
 
@@ -208,7 +212,7 @@ Public Class frmStopWatch
         TimeTotal = EndTime.Subtract(StartTime)
         txtEnd.Text = Format(EndTime, "G")
         txtTime.Text = Format(TimeTotal.Days, "###0") & " days  " & Format(TimeTotal.Hours, "###0") & ":" & Format(TimeTotal.Minutes, "00") & ":" & Format(TimeTotal.Seconds, "00")
-        WakeSet = CeRunAppAtTime(FullAppName, Nothing)
+        WakeSet = CeRunAppAtTime(FullAppName, IntPtr.Zero)
 
     End Sub
 
@@ -234,7 +238,8 @@ Public Class frmStopWatch
                 ' TimeTo is the absolute whole-second distance to EndTime, so it counts up again
                 ' after the end. The keep-awake step therefore also fires in the first
                 ' WakeLeadTime seconds of overage. DateDiff truncates, so TimeTo is 0 for a second
-                ' on each side of EndTime, and the completion branch runs on the first such tick.
+                ' on each side of EndTime, and the completion branch runs on the first such tick,
+                ' or on the first tick after EndTime when a late tick skips both.
                 TimeTo = CType(Math.Abs(DateDiff(DateInterval.Second, Now, EndTime)), Integer)
 
                 ' Timing kludge to keep the hardware awake during the last WakeLeadTime seconds
@@ -244,7 +249,7 @@ Public Class frmStopWatch
                     SystemTimerReset()
                 End If
 
-                If TimeTo = 0 And lblTime.Text <> "Overage" Then
+                If (TimeTo = 0 Or EndTime < Now) And lblTime.Text <> "Overage" Then
                     lblTime.Text = "Overage"
                     makenoise()
                     MessageBox.Show("COUNTDOWN COMPLETE!")

@@ -1,6 +1,6 @@
 /* Stand-in for Windows CE's coredll, which no machine here has: the device is not rebuilt.
- * It exports the three functions that frmStopWatch declares, writes one line a call to
- * standard error with what it was given, and returns success. */
+ * It exports the three functions that frmStopWatch declares and writes one line a call to
+ * standard error with what it was given. */
 #include <stdio.h>
 #include <stdint.h>
 
@@ -8,12 +8,16 @@ typedef struct {
     int16_t wYear, wMonth, wDayOfWeek, wDay, wHour, wMinute, wSecond, wMilliseconds;
 } SYSTEMTIME;
 
-/* A zeroed time clears the wake. Returns TRUE. */
+/* A null time clears the wake; a time that is no date (a zeroed one) is refused with FALSE,
+ * and any wake already set is kept. Returns TRUE otherwise. */
 int CeRunAppAtTime(const char *appName, const SYSTEMTIME *execTime)
 {
-    if (execTime == NULL || execTime->wYear == 0)
+    if (execTime == NULL)
         fprintf(stderr, "coredll: CeRunAppAtTime %s: wake cleared\n", appName);
-    else
+    else if (execTime->wMonth < 1 || execTime->wMonth > 12 || execTime->wDay < 1) {
+        fprintf(stderr, "coredll: CeRunAppAtTime %s: invalid time refused\n", appName);
+        return 0;
+    } else
         fprintf(stderr, "coredll: CeRunAppAtTime %s: wake at %04d-%02d-%02d %02d:%02d:%02d\n",
                 appName, execTime->wYear, execTime->wMonth, execTime->wDay,
                 execTime->wHour, execTime->wMinute, execTime->wSecond);

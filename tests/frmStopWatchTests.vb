@@ -128,16 +128,32 @@ Public Class frmStopWatchTests
         Assert.Equal({"COUNTDOWN COMPLETE!"}, Messages)
         Assert.Equal("Overage", Form.lblTime.Text)
         Assert.True(Form.WatchTimer.Enabled)
+
+        ' A tick that comes late, past both seconds around EndTime, still completes the countdown.
+        Form.btnEnd.PerformClick()
+        StartCountdown("0", "0", "1")
+        Thread.Sleep(3000)
+        PumpUntil(Function() Messages.Count > 1, 3)
+        Assert.Equal({"COUNTDOWN COMPLETE!", "COUNTDOWN COMPLETE!"}, Messages)
+        Assert.Equal("Overage", Form.lblTime.Text)
     End Sub
 
     <Fact>
-    Public Sub LongCountdownSetsAWakeAndStopClearsIt()
+    Public Sub LongCountdownSetsAWakeAndStopOrCloseClearsIt()
         StartForm()
         StartCountdown("0", "1", "5")
         Assert.Equal(EndsAfter(TimeSpan.FromSeconds(65)), Form.txtEnd.Text)
         Form.btnEnd.PerformClick()
         Assert.False(Form.WatchTimer.Enabled)
         Assert.Empty(Messages)
+        ' The stand-in, like the device, refuses a zeroed time and takes a null one as clearing.
+        Dim WakeSet As FieldInfo = GetType(frmStopWatch).GetField("WakeSet", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.True(WakeSet.GetValue(Form))
+
+        ' Closing the form clears a wake as well.
+        StartCountdown("0", "1", "5")
+        Form.Close()
+        Assert.True(WakeSet.GetValue(Form))
     End Sub
 
     <Fact>
