@@ -367,7 +367,7 @@ Public Class frmStopWatch
     End Sub
 
     ' CheckedChanged, since Mono raises no CheckStateChanged when LoadSettings sets Checked.
-    Private Sub chkRepeat_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkRepeat.CheckedChanged
+    Private Sub chkRepeat_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkRepeat.CheckedChanged
         lblInterval.Enabled = chkRepeat.Checked
         cmbRepeatInterval.Enabled = chkRepeat.Checked
     End Sub
