@@ -115,13 +115,11 @@ Public Class frmStopWatch
         ' on cmb list change event 
         Me.txtFname.Text = DefaultWave
         ' The alert is rebuilt on each load, so Play uses whichever file was last saved.
-        Dim tAlert As New Sound(DefaultWave)
-        alert = tAlert
+        alert = New Sound(DefaultWave)
  
     End Sub
 
     Private Sub btnStart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnStart.Click
-        Const CheckedState As Boolean = True
         Select Case ChkCountdown.Checked
 
             Case Is = False
@@ -131,7 +129,7 @@ Public Class frmStopWatch
                 BtnStartedState()
                 WatchTimer.Enabled() = True
 
-            Case Is = CheckedState
+            Case Is = True
                 If IsNumeric(DownHours.Text) = False Then
                     If Not Me.chkMute.Checked Then
                         Beep()
@@ -225,14 +223,13 @@ Public Class frmStopWatch
     ''' tick does not make the display drift.
     ''' </summary>
     Private Sub WatchTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles WatchTimer.Tick
-        Const CheckedState As Boolean = True
         Dim TimeTo As Integer
         Select Case ChkCountdown.Checked
             Case Is = False
                 txtEnd.Text = Format(DateAndTime.Now, "G")
                 TimeTotal = DateAndTime.Now.Subtract(StartTime)
                 txtTime.Text = Format(TimeTotal.Days, "###0") & " days  " & Format(TimeTotal.Hours, "###0") & ":" & Format(TimeTotal.Minutes, "00") & ":" & Format(TimeTotal.Seconds, "00")
-            Case Is = CheckedState
+            Case Is = True
                 TimeTotal = EndTime.Subtract(DateAndTime.Now)
                 txtTime.Text = Format(TimeTotal.Days, "###0") & " days  " & Format(TimeTotal.Hours, "###0") & ":" & Format(TimeTotal.Minutes, "00") & ":" & Format(TimeTotal.Seconds, "00")
                 ' TimeTo is the absolute whole-second distance to EndTime, so it counts up again
@@ -294,11 +291,9 @@ Public Class frmStopWatch
     ''' IsNumeric.
     ''' </summary>
     Public Function IsNumeric(ByVal strNumeric As String) As Boolean
-        Dim r As Regex, ReturnValue As Boolean, TestString As String = strNumeric.Trim()
-        r = New Regex("^[0-9]+$")
+        Dim r As New Regex("^[0-9]+$")
 
-        ReturnValue = r.IsMatch(TestString)
-        Return (ReturnValue)
+        Return r.IsMatch(strNumeric.Trim())
     End Function
 
     Private Sub BtnStartedState()
@@ -380,8 +375,7 @@ Public Class frmStopWatch
         If FileBrowse.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             DefaultWave = FileBrowse.FileName
             Me.txtFname.Text = DefaultWave
-            Dim tAlert As New Sound(DefaultWave)
-            alert = tAlert
+            alert = New Sound(DefaultWave)
         End If
     End Sub
 
