@@ -127,7 +127,7 @@ Public Class frmStopWatch
                 StartTime = DateAndTime.Now
                 txtStart.Text = Format(StartTime, "G")
                 BtnStartedState()
-                WatchTimer.Enabled() = True
+                WatchTimer.Enabled = True
 
             Case Is = True
                 If IsNumeric(DownHours.Text) = False Then
@@ -196,7 +196,7 @@ Public Class frmStopWatch
                 Else
                     WakeTime = StartTime
                 End If
-                WatchTimer.Enabled() = True
+                WatchTimer.Enabled = True
         End Select
 
 
@@ -316,7 +316,7 @@ Public Class frmStopWatch
     End Sub
 
     Private Sub BtnEndedState()
-        WatchTimer.Enabled() = False
+        WatchTimer.Enabled = False
         btnEnd.Enabled = False
         btnReset.Enabled = True
         btnStart.Enabled = True
@@ -336,7 +336,7 @@ Public Class frmStopWatch
             lblTime.Text = "Elapsed Time"
         End If
         ' The timer is stopped here too, so Reset during a run leaves nothing ticking.
-        WatchTimer.Enabled() = False
+        WatchTimer.Enabled = False
         txtStart.Text = ""
         txtEnd.Text = ""
         txtTime.Text = ""
